@@ -47,16 +47,20 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class DataPointCollection
-        Friend ReadOnly Values As New List(Of Double)
+        Inherits ObjectModel.Collection(Of Double)
         Friend Chart As Control
 
         Public Sub AddY(y As Double)
-            Values.Add(y)
+            Add(y)
+        End Sub
+
+        Protected Overrides Sub InsertItem(index As Integer, item As Double)
+            MyBase.InsertItem(index, item)
             Chart?.Invalidate()
         End Sub
 
-        Public Sub Clear()
-            Values.Clear()
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
             Chart?.Invalidate()
         End Sub
     End Class
@@ -145,10 +149,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 g.DrawString(axis.Title, Font, Brushes.Black, 0, 0)
                 g.ResetTransform()
             End If
-            Dim count = Series.Max(Function(s) s.Points.Values.Count)
+            Dim count = Series.Max(Function(s) s.Points.Count)
             g.SetClip(plot)
-            For Each line In Series.Where(Function(s) s.Points.Values.Count > 1)
-                Dim points = line.Points.Values.Select(Function(v, x) New PointF(plot.Left + CSng(x * plot.Width / (count - 1)), toY(v)))
+            For Each line In Series.Where(Function(s) s.Points.Count > 1)
+                Dim points = line.Points.Select(Function(v, x) New PointF(plot.Left + CSng(x * plot.Width / (count - 1)), toY(v)))
                 Using linePen As New Pen(line.Color, 2)
                     g.DrawLines(linePen, points.ToArray())
                 End Using

@@ -54,7 +54,7 @@ Namespace DalSemi.OneWire.Adapter
                 Case &HE, &HF
                     word = CInt(Amps * 512 * SenseOhms * 1000)
                 Case &H10, &H11
-                    word = CInt((drawnMah - acrStartMah) * SenseOhms * 1000 / 6.25)
+                    word = Int((drawnMah - acrStartMah) * SenseOhms * 1000 / 6.25) ' whole counts only
                 Case Else
                     Return registers(register)
             End Select

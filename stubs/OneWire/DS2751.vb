@@ -7,6 +7,7 @@ Namespace DalSemi.OneWire.Adapter
         Private Const EepromStart As Integer = &H20
         Private Const SenseOhms As Double = 0.025, LoadOhms As Double = 2, CellOhms As Double = 0.1
         Private Const FullVolts As Double = 1.4, EmptyVolts As Double = 0.8, CapacityMah As Double = 5
+        Private Const MahPerCount As Double = 6.25 / (SenseOhms * 1000) ' one ACR count
 
         Private ReadOnly registers(255) As Byte
         Private ReadOnly eeprom(31) As Byte
@@ -54,7 +55,7 @@ Namespace DalSemi.OneWire.Adapter
                 Case &HE, &HF
                     word = CInt(Amps * 512 * SenseOhms * 1000)
                 Case &H10, &H11
-                    word = Int((drawnMah - acrStartMah) * SenseOhms * 1000 / 6.25) ' whole counts only
+                    word = Int((drawnMah - acrStartMah) / MahPerCount) ' whole counts only
                 Case Else
                     Return registers(register)
             End Select
@@ -65,7 +66,7 @@ Namespace DalSemi.OneWire.Adapter
             Discharge()
             registers(register) = value
             If register = &H10 OrElse register = &H11 Then
-                acrStartMah = drawnMah - (256 * registers(&H10) + registers(&H11)) * 6.25 / (SenseOhms * 1000)
+                acrStartMah = drawnMah - (256 * registers(&H10) + registers(&H11)) * MahPerCount
             End If
         End Sub
 

@@ -85,6 +85,7 @@ Public Class Form1
             Timer1.Enabled = True
         Catch ex As Exception
             ResultsTextBox.Text = "Error: " & ex.ToString
+            If adapter IsNot Nothing Then adapter.EndExclusive()
         End Try
     End Sub
 
@@ -138,6 +139,7 @@ Public Class Form1
                 CurrentD.Text = Format(Current, "0.000")
 
                 logdata = logdata & vbNewLine & Sampletime.ToString("hh\:mm\:ss") & vbTab & Format(ACR, "#0.00") & vbTab & Format(VoltageU, "#0.000") & vbTab & Format(VoltageL, "#0.000") & vbTab & Format(Current, "#0.000")
+                If I > UBound(VoltageDataU) Then ReDim Preserve VoltageDataU(2 * I), VoltageDataL(2 * I)
                 VoltageDataU(I) = VoltageU
                 VoltageDataL(I) = VoltageL
 
@@ -186,6 +188,8 @@ Public Class Form1
             ActivityPicture.Refresh()
 
         Catch ex As Exception
+            ResultsTextBox.Text = "Error: " & ex.ToString
+        Finally
             adapter.EndExclusive()
         End Try
 
@@ -244,7 +248,7 @@ Public Class Form1
             FileWriter.Close()
 
         Catch ex As Exception
-
+            MsgBox("Error: " & ex.Message)
         End Try
     End Sub
 

@@ -46,12 +46,12 @@ Public Class Form1Tests
         Loop
     End Sub
 
-    ' Answers the next dialog that the program opens: types the text into its editable combo
-    ' box, if given, and presses the named button.
-    Private Sub Answer(button As String, Optional text As String = Nothing)
+    ' Answers the next dialog that the program opens with the named button: types the text into
+    ' its editable combo box, if given, and presses the button. The timer stops once it has.
+    Private Function Answer(button As String, Optional text As String = Nothing) As Timer
         Dim typist As New Timer With {.Interval = 200}
         AddHandler typist.Tick, Sub()
-                                    Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open IsNot shown)
+                                    Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open IsNot shown AndAlso Descendants(open).OfType(Of Button).Any(Function(part) part.Text = button))
                                     If dialog Is Nothing Then Return
                                     typist.Dispose()
                                     Dim parts = Descendants(dialog)
@@ -59,7 +59,8 @@ Public Class Form1Tests
                                     parts.OfType(Of Button).First(Function(part) part.Text = button).PerformClick()
                                 End Sub
         typist.Start()
-    End Sub
+        Return typist
+    End Function
 
     Private Shared Function Descendants(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(child) Descendants(child).Prepend(child))
@@ -116,11 +117,15 @@ Public Class Form1Tests
         Assert.Equal("0.00", Field("ACRD").Text)
     End Sub
 
-    <Fact>
-    Public Sub MeasuringLogsEachTickAndStopsWhenTheCellIsEmpty()
+    ' The second case stands for a test that has run for more samples than the first arrays hold.
+    <Theory>
+    <InlineData(1L)>
+    <InlineData(100001L)>
+    Public Sub MeasuringLogsEachTickAndStopsWhenTheCellIsEmpty(sample As Long)
         Start()
         DirectCast(Field("VoltageEmpty2"), NumericUpDown).Value = 1300
         Click("StartButton")
+        GetType(Form1).GetField("I", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(shown, sample)
         Run(1.2)
         Assert.Equal({"1.401", "1.332", "0.659", "0.00", "00:00:01"}, {"VoltageD", "VoltageDL", "CurrentD", "ACRD", "Time"}.Select(Function(name) Field(name).Text))
         Assert.Equal(4, shown.logdata.Split({vbNewLine}, StringSplitOptions.None).Length)
@@ -145,7 +150,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub SaveDataWritesTheLogAndNothingWhenCancelled()
+    Public Sub SaveDataWritesTheLogNothingWhenCancelledAndTellsWhenItCannot()
         Dim saved = IO.Path.Combine(folder, "log.txt")
         Start()
         Click("StartButton")
@@ -158,6 +163,12 @@ Public Class Form1Tests
         Click("SaveButton")
         Assert.Equal(shown.logdata & Environment.NewLine, IO.File.ReadAllText(saved))
         Assert.StartsWith("Date/Time of test:", shown.logdata)
+        Answer("Save", IO.Path.Combine(folder, New String("x"c, 300)))
+        Dim told = Answer("OK")
+        Click("SaveButton")
+        Dim unanswered = told.Enabled
+        told.Dispose()
+        Assert.False(unanswered, "No message tells that the data were not saved")
     End Sub
 
     Private Shared Function Xdotool(arguments As String) As String

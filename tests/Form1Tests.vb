@@ -51,12 +51,11 @@ Public Class Form1Tests
     Private Function Answer(button As String, Optional text As String = Nothing) As Timer
         Dim typist As New Timer With {.Interval = 200}
         AddHandler typist.Tick, Sub()
-                                    Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open IsNot shown AndAlso Descendants(open).OfType(Of Button).Any(Function(part) part.Text = button))
-                                    If dialog Is Nothing Then Return
+                                    Dim pressed = Application.OpenForms.Cast(Of Form).Where(Function(open) open IsNot shown).SelectMany(AddressOf Descendants).OfType(Of Button).FirstOrDefault(Function(part) part.Text = button)
+                                    If pressed Is Nothing Then Return
                                     typist.Dispose()
-                                    Dim parts = Descendants(dialog)
-                                    If text IsNot Nothing Then parts.OfType(Of ComboBox).First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = text
-                                    parts.OfType(Of Button).First(Function(part) part.Text = button).PerformClick()
+                                    If text IsNot Nothing Then Descendants(pressed.FindForm()).OfType(Of ComboBox).First(Function(box) box.DropDownStyle = ComboBoxStyle.DropDown).Text = text
+                                    pressed.PerformClick()
                                 End Sub
         typist.Start()
         Return typist
